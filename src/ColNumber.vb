@@ -2,17 +2,17 @@
 ''' GasName to ppmTwa follow the CsvHeader2 column order, and Count stays last as the member count.
 ''' </summary>
 Friend Enum ColNumber
-    Icon
+    Status
     GasName
     Formula
     Factor
     ShortName
-    ppb1stAlarm
-    ppb2ndAlarm
+    PpbAlarm1
+    PpbAlarm2
     ppbStel
     ppbTwa
-    ppm1stAlarm
-    ppm2ndAlarm
+    PpmAlarm1
+    PpmAlarm2
     ppmStel
     ppmTwa
     Upload

@@ -126,7 +126,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Read Gas List.
+        '''  Looks up a localized string similar to EN.
         '''</summary>
         Friend ReadOnly Property STRING_000() As String
             Get
@@ -153,7 +153,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Read Gas List. Sent Command = [DetectorOff]. Please turn off the [Detector off] button..
+        '''  Looks up a localized string similar to Gas.
         '''</summary>
         Friend ReadOnly Property STRING_003() As String
             Get
@@ -162,7 +162,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Yes.
+        '''  Looks up a localized string similar to Delete the selected gas?.
         '''</summary>
         Friend ReadOnly Property STRING_004() As String
             Get
@@ -171,7 +171,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to No.
+        '''  Looks up a localized string similar to A CSV file can be opened only in SuperUser mode..
         '''</summary>
         Friend ReadOnly Property STRING_005() As String
             Get
@@ -180,7 +180,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Save.
+        '''  Looks up a localized string similar to This file is not a gas list file..
         '''</summary>
         Friend ReadOnly Property STRING_006() As String
             Get
@@ -189,7 +189,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Close.
+        '''  Looks up a localized string similar to gases to upload.
         '''</summary>
         Friend ReadOnly Property STRING_007() As String
             Get
@@ -198,7 +198,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Didn&apos;t recognize the value of [Gas Name].
+        '''  Looks up a localized string similar to errors.
         '''</summary>
         Friend ReadOnly Property STRING_008() As String
             Get
@@ -207,7 +207,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Didn&apos;t recognize the value of [Short Name].
+        '''  Looks up a localized string similar to The gas list was downloaded from the instrument..
         '''</summary>
         Friend ReadOnly Property STRING_009() As String
             Get
@@ -216,7 +216,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Gas List of the Unit was successfully updated..
+        '''  Looks up a localized string similar to Download failed. Check the cable and the instrument, then try again..
         '''</summary>
         Friend ReadOnly Property STRING_010() As String
             Get
@@ -225,7 +225,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Transfer failed.  Please check the Serial Cable and retry it again..
+        '''  Looks up a localized string similar to The gas list was uploaded to the instrument..
         '''</summary>
         Friend ReadOnly Property STRING_011() As String
             Get
@@ -234,7 +234,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Send Gas List.
+        '''  Looks up a localized string similar to Upload failed. Check the cable and the instrument, then try again..
         '''</summary>
         Friend ReadOnly Property STRING_012() As String
             Get
@@ -243,7 +243,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Port(COM1-4) hasn&apos;t detected. Please connect with Serial Cable or restart this Application again..
+        '''  Looks up a localized string similar to Erase the gas list in the instrument&apos;s flash memory?.
         '''</summary>
         Friend ReadOnly Property STRING_013() As String
             Get
@@ -252,7 +252,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Please connect with Serial Cable..
+        '''  Looks up a localized string similar to The flash memory was erased..
         '''</summary>
         Friend ReadOnly Property STRING_014() As String
             Get
@@ -261,7 +261,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Shortcut of [Edit Gas List] = Up : Ctrl+U, Down : Ctrl+D, Left : Ctrl+L, Right : Ctrl+R.
+        '''  Looks up a localized string similar to Erasing the flash memory failed..
         '''</summary>
         Friend ReadOnly Property STRING_015() As String
             Get
@@ -270,7 +270,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Check version info.
+        '''  Looks up a localized string similar to is already in the list..
         '''</summary>
         Friend ReadOnly Property STRING_016() As String
             Get
@@ -279,7 +279,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Waiting.
+        '''  Looks up a localized string similar to Gases with errors are not uploaded. Continue?.
         '''</summary>
         Friend ReadOnly Property STRING_017() As String
             Get
@@ -288,7 +288,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Bad data was returned from the device..
+        '''  Looks up a localized string similar to has an invalid value..
         '''</summary>
         Friend ReadOnly Property STRING_018() As String
             Get
@@ -297,7 +297,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Saving this file shows the wrong layout. Do save it anyway?.
+        '''  Looks up a localized string similar to The file could not be decrypted..
         '''</summary>
         Friend ReadOnly Property STRING_019() As String
             Get
@@ -306,7 +306,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to An incorrect line exists. File was not saved..
+        '''  Looks up a localized string similar to The file could not be saved..
         '''</summary>
         Friend ReadOnly Property STRING_020() As String
             Get
@@ -315,7 +315,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Transfer failed.  Please restart it again or check the Serial Cable..
+        '''  Looks up a localized string similar to Save the gas list .
         '''</summary>
         Friend ReadOnly Property STRING_021() As String
             Get
@@ -324,7 +324,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Write Erroneous Data stops..
+        '''  Looks up a localized string similar to The 1st alarm must not be higher than the 2nd alarm..
         '''</summary>
         Friend ReadOnly Property STRING_022() As String
             Get
@@ -333,7 +333,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to The length of [Gas Name] has to be less than 18 characters..
+        '''  Looks up a localized string similar to Keep the short names, alarms and upload flags of gases that are in the current list?.
         '''</summary>
         Friend ReadOnly Property STRING_023() As String
             Get
@@ -342,7 +342,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to The length of [Short Name] has to be less than 6 characters..
+        '''  Looks up a localized string similar to (edited).
         '''</summary>
         Friend ReadOnly Property STRING_024() As String
             Get
@@ -351,7 +351,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Don&apos;t Save.
+        '''  Looks up a localized string similar to Instrument.
         '''</summary>
         Friend ReadOnly Property STRING_025() As String
             Get
@@ -360,7 +360,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Enter Key pushed.
+        '''  Looks up a localized string similar to A favourite gas is always uploaded..
         '''</summary>
         Friend ReadOnly Property STRING_026() As String
             Get
@@ -369,9 +369,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Restore at first Turn off the Main power, then turn on the main power for restarting.
-        '''
-        '''When the Gas list Version error occurs on the Unit, push triangle + GX-6000 switch with upper lamp switch button. Then turn off all lamp.  Then push the Enter key..
+        '''  Looks up a localized string similar to The default gas is always uploaded..
         '''</summary>
         Friend ReadOnly Property STRING_027() As String
             Get
@@ -380,7 +378,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to The length of [{0}] has to be less than {1} Digit(s).
+        '''  Looks up a localized string similar to Isobutylene is always uploaded..
         '''</summary>
         Friend ReadOnly Property STRING_028() As String
             Get
@@ -389,7 +387,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to This GasList has already displayed. Please change the Display of the Name in Case 1..
+        '''  Looks up a localized string similar to The default gas, Isobutylene and the favourites stay marked for upload..
         '''</summary>
         Friend ReadOnly Property STRING_029() As String
             Get
@@ -398,7 +396,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to The Display of the Gas Name has already occupied. Please change it to Another gas name in Case1..
+        '''  Looks up a localized string similar to This instrument&apos;s ROM does not support the 10.0 eV lamp list (ROM number below 05606)..
         '''</summary>
         Friend ReadOnly Property STRING_030() As String
             Get
@@ -407,7 +405,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to ROM No has to be selected..
+        '''  Looks up a localized string similar to ?.
         '''</summary>
         Friend ReadOnly Property STRING_031() As String
             Get
@@ -416,7 +414,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to before change-mode to &apos;EDIT Gas List&apos;, please press [ENTER] key on left side panel of unit, to ensure display is on the [DATA] screen, and detector is ON..
+        '''  Looks up a localized string similar to This instrument&apos;s ROM does not support the 11.7 eV lamp list (ROM number below 05861)..
         '''</summary>
         Friend ReadOnly Property STRING_032() As String
             Get
