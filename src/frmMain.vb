@@ -489,9 +489,9 @@ Public Class frmMain
             Dim fs As New FileStream(fname, FileMode.Create)
             writer = New StreamWriter(fs, System.Text.Encoding.Default)
 
-            ' Fields 13 and 14 of the header carry the default PID and the list version that
-            ' OpenDataFile reads back.
-            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & SelectedPID & "," & DataVersion)
+            ' Fields 13 and 14 of the header carry the default gas's 1-based row position and the
+            ' list version that OpenDataFile reads back.
+            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & (FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
             j = 0
             For Each row In gridGasTable.Rows
                 j = j + 1
@@ -507,10 +507,8 @@ Public Class frmMain
                     End If
                     sGas(i) = GasName
                 Next
-                ' j counts every grid row, empty ones included, and is looked up as a row id in
-                ' gridUsual. The stored value is that favourite's 1-based slot, or 0 when not
-                ' found.
-                sGas(12) = FindUsualItem(j) + 1
+                ' The stored value is the row's 1-based favourite slot, or 0 when it is none.
+                sGas(12) = FindUsualItem(CType(row.Tag, stTag).id) + 1
                 writer.WriteLine(String.Join(",", sGas))
             Next
 
@@ -885,9 +883,9 @@ Public Class frmMain
                 Next
 
                 ' Field 13 is a 1-based favourite slot, and 0 means none. A slot above 30 throws
-                ' and ends the read.
+                ' and ends the read. The slot keeps the row's id, which the sort does not change.
                 If value(12) > 0 Then
-                    UsualDown(value(12) - 1) = line - 1
+                    UsualDown(value(12) - 1) = CType(row.Tag, stTag).id
                 End If
                 tag = row.Tag
                 tag.valid = CheckValues(row, True)
@@ -1165,8 +1163,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Rebuilds the favourites from UsualDown by selecting each stored row and running
-    ''' btnAdd_Click. Entries are 1-based grid positions, and 0 or values beyond the grid are
-    ''' skipped.
+    ''' btnAdd_Click. Entries are row ids, and 0 or values beyond the grid are skipped.
     ''' </summary>
     Private Sub setUsual()
         Dim row As DataGridViewRow, i As Integer, rowIdx As Integer
@@ -1179,7 +1176,7 @@ Public Class frmMain
         For i = 0 To 29
             If UsualDown(i) <= 0 Then Continue For
             If UsualDown(i) > gridGasTable.Rows.Count Then Continue For
-            rowIdx = UsualDown(i) - 1
+            rowIdx = FindGasTableItem(UsualDown(i))
             gridGasTable.Rows(rowIdx).Selected = True
 
             btnAdd_Click(e, ea)
@@ -1621,7 +1618,7 @@ Public Class frmMain
                 tag = row.Tag
                 idx = FindUsualItem(tag.id)
                 If idx >= 0 Then
-                    gridUsual.Rows(idx).SetValues(rowGasValues)
+                    gridUsual.Rows(idx).SetValues(rowGasValues.Take(gridUsual.ColumnCount).ToArray())
                 End If
             End If
             DispItemCnt()
@@ -1636,10 +1633,6 @@ Public Class frmMain
     ''' </summary>
     Private Sub ContextMenuStrip1_Opened(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenuStrip1.Opened
         Dim tag As stTag
-
-        If nUserLevel < UserLevel.SuperUser Then
-            ContextMenuStrip1.Items("mnuDelete").Enabled = False
-        End If
 
         If gridGasTable.SelectedRows.Count <> 1 Then
             ContextMenuStrip1.Items("mnuEdit").Enabled = False
@@ -1657,6 +1650,10 @@ Public Class frmMain
                 ContextMenuStrip1.Items("mnuDelete").Enabled = False
                 ContextMenuStrip1.Items("mnuDefault").Enabled = False
             End If
+        End If
+
+        If nUserLevel < UserLevel.SuperUser Then
+            ContextMenuStrip1.Items("mnuDelete").Enabled = False
         End If
     End Sub
 

@@ -11,12 +11,13 @@ Imports GX6000PID
 Friend Module Ui
     Private WithEvents tmr As Timer
     Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private pending As Boolean
     ''' <summary>Texts of the message boxes that were answered, in order.</summary>
     Friend ReadOnly Messages As New List(Of String)
 
     ''' <summary>Opens the main window in a new empty work folder, as the user level given.</summary>
-    Friend Function StartMain(Optional ByVal level As modApplication.UserLevel = modApplication.UserLevel.Normal) As frmMain
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "gx6000pid-" & Guid.NewGuid().ToString("N"))
+    Friend Function StartMain(Optional ByVal level As modApplication.UserLevel = modApplication.UserLevel.Normal, Optional ByVal dir As String = Nothing) As frmMain
+        If dir Is Nothing Then dir = Path.Combine(Path.GetTempPath(), "gx6000pid-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         ' The test host is the running exe here, so the default lists go beside it as they do beside
         ' the program's exe.
@@ -32,10 +33,19 @@ Friend Module Ui
         g_SelectedPID = 0
         Messages.Clear()
         answers.Clear()
+        If tmr Is Nothing Then
+            tmr = New Timer()
+            tmr.Interval = 50
+            tmr.Start()
+        End If
         Dim f As frmMain = GX6000PID.My.MyProject.Forms.frmMain
         f.Show()
         If level <> modApplication.UserLevel.Normal Then
+            ' The switch is read from the command line in Load; the same settings and list follow here.
             nUserLevel = level
+            f.gridGasTable.AllowUserToAddRows = (level = modApplication.UserLevel.SuperUser)
+            f.txtDataVersion.ReadOnly = (level <> modApplication.UserLevel.SuperUser)
+            f.btnPGL.PerformClick()
         End If
         Return f
     End Function
@@ -45,11 +55,6 @@ Friend Module Ui
         For Each a In actions
             answers.Enqueue(a)
         Next
-        If tmr Is Nothing Then
-            tmr = New Timer()
-            tmr.Interval = 50
-        End If
-        tmr.Start()
     End Sub
 
     ''' <summary>An answer that presses the message box button with this text.</summary>
@@ -67,14 +72,48 @@ Friend Module Ui
                End Sub
     End Function
 
+    ''' <summary>An answer that types a path into a file dialog and presses its Open or Save button.</summary>
+    Friend Function Choose(ByVal fileName As String) As Action(Of Form)
+        Return Sub(dialog As Form)
+                   Dim name As ComboBox = Find(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   name.Text = fileName
+                   Find(Of Button)(dialog, Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>The first control of type T below parent that passes the check.</summary>
+    Friend Function Find(Of T As Control)(ByVal parent As Control, ByVal check As Func(Of T, Boolean)) As T
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T AndAlso check(CType(c, T)) Then Return CType(c, T)
+            Dim inner As T = Find(Of T)(c, check)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
     Private Sub tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmr.Tick
-        If answers.Count = 0 Then
-            tmr.Stop()
-            Return
-        End If
-        For Each f As Form In Application.OpenForms
+        If pending Then Return
+        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+            Dim f As Form = Application.OpenForms(i)
             If f.Modal AndAlso f.Visible Then
-                answers.Dequeue()(f)
+                If answers.Count > 0 Then
+                    ' Posted, so that a dialog the answer opens runs outside this tick.
+                    Dim answer As Action(Of Form) = answers.Dequeue()
+                    pending = True
+                    f.BeginInvoke(New Action(Sub()
+                                                 pending = False
+                                                 Try
+                                                     answer(f)
+                                                 Catch ex As Exception
+                                                     Messages.Add("answer failed: " & ex.Message)
+                                                     f.DialogResult = DialogResult.Cancel
+                                                 End Try
+                                             End Sub))
+                Else
+                    ' A dialog nobody expected is closed, so the test fails instead of waiting.
+                    Messages.Add("unexpected dialog " & f.Text)
+                    f.DialogResult = DialogResult.Cancel
+                End If
                 Return
             End If
         Next
