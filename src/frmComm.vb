@@ -96,8 +96,8 @@ Public Class frmComm
                     sendCnt = 1003
                     cmdResult = CommDownload() 'ダウンロード
                     If cmdResult Then
-                        'upload.tmp,download.tmpを比較
-                        cmdResult = CompareData("upload.tmp", "download.tmp")
+                        'Upload.tmp,Download.tmpを比較
+                        cmdResult = CompareData("Upload.tmp", "Download.tmp")
                     End If
                 End If
             Case CommFunc.EraseFlash

@@ -84,4 +84,15 @@ Public Class RuleTests
         Assert.Equal(GX6000PID.My.Resources.STRING_005, Ui.Messages(1))
         Assert.Equal(GX6000PID.My.Resources.STRING_006, Ui.Messages(2))
     End Sub
+
+    <Fact>
+    Public Sub ChecksumsMatchTheFrameAndRefuseDamage()
+        Assert.Equal(&H7D, CalcSum("AB"))
+        Dim body As String = Chr(2) & "00LS,ACK,2,003" & Chr(3)
+        Dim frame As String = body & Hex(CalcSum(body)).PadLeft(2, "0"c) & Chr(4)
+        Assert.True(CheckSum(frame))
+        Assert.Equal("2,003", GetCmdData(frame))
+        Assert.False(CheckSum(frame.Replace("003", "004")))
+        Assert.False(CheckSum(body & "0"))
+    End Sub
 End Class

@@ -95,7 +95,8 @@ Friend Module Ui
         If pending Then Return
         For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
             Dim f As Form = Application.OpenForms(i)
-            If f.Modal AndAlso f.Visible Then
+            ' The communication dialog closes by itself when its exchange ends.
+            If f.Modal AndAlso f.Visible AndAlso Not TypeOf f Is frmComm Then
                 If answers.Count > 0 Then
                     ' Posted, so that a dialog the answer opens runs outside this tick.
                     Dim answer As Action(Of Form) = answers.Dequeue()
