@@ -114,9 +114,9 @@ Public Class frmComm
         End If
 
         If cmdResult = True Then
-            Me.DialogResult = DialogResult.OK
+            e.Result = DialogResult.OK
         Else
-            Me.DialogResult = DialogResult.Abort
+            e.Result = DialogResult.Abort
         End If
 
     End Sub
@@ -462,6 +462,9 @@ Public Class frmComm
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        ' The result is set here, on the form's thread: Mono closes a modal form as soon as its
+        ' result is set, and doing that from the worker's thread can leave the dialog open.
+        If e.Error Is Nothing Then Me.DialogResult = e.Result
         Me.Close()
     End Sub
 

@@ -235,6 +235,8 @@ Public Class frmMain
             chkAll.Enabled = False
             txtDataVersion.ReadOnly = True
             ContextMenuStrip1.Items.Clear()
+            ' Mono opens an empty menu (and raises Opened for it), so the grid gets none.
+            gridGasTable.ContextMenuStrip = Nothing
             TitleStr = "GX-6000 PID Gas List Editor (Pno.07146)"
         Else
             cntnRight.Panel1.Enabled = True

@@ -88,6 +88,7 @@ Public Class CommTests
     Public Sub DetectorOffIsSentAndLoggedInDevelopmentMode()
         Dim f As frmMain = Connect()
         g_DevEnv = True
+        f.tmrCommStat.Stop()
         commFlag = False
 
         Ui.CallPrivate(f, "Timer1_Tick", Nothing, EventArgs.Empty)
