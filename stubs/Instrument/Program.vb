@@ -13,11 +13,13 @@ Module Program
 
     Private Class Lamp
         Public Records As New SortedDictionary(Of Integer, String)
-        Public Groups As String = String.Join(",", Enumerable.Repeat("****", 26))
-        Public Favourites As String = String.Join(",", Enumerable.Repeat("000", 30))
-        Public Last As String = String.Join(",", Enumerable.Repeat("000", 7))
-        Public DefaultGas As String = "0,000"
-        Public Version As String = New String(" "c, 14)
+        ' What LN, LU, LR, LS and LV write and read back: groups, favourites, last gases, default gas, version.
+        Public Fields As New Dictionary(Of String, String) From {
+            {"LN", String.Join(",", Enumerable.Repeat("****", 26))},
+            {"LU", String.Join(",", Enumerable.Repeat("000", 30))},
+            {"LR", String.Join(",", Enumerable.Repeat("000", 7))},
+            {"LS", "0,000"},
+            {"LV", New String(" "c, 14)}}
     End Class
 
     ReadOnly Lamps As Lamp() = {New Lamp(), New Lamp(), New Lamp()}
@@ -100,35 +102,16 @@ Module Program
                 Dim no As Integer = CInt(fields(2))
                 If lamp.Records.ContainsKey(no) Then Return Reply(code, lamp.Records(no))
                 Return Reply(code, fields(2) & "," & NAK)
-            Case "LN,W"
-                lamp.Groups = rest
-                Return Reply(code, "")
-            Case "LN,R"
-                Return Reply(code, lamp.Groups)
-            Case "LU,W"
-                lamp.Favourites = rest
-                Return Reply(code, "")
-            Case "LU,R"
-                Return Reply(code, lamp.Favourites)
-            Case "LR,W"
-                lamp.Last = rest
-                Return Reply(code, "")
-            Case "LR,R"
-                Return Reply(code, lamp.Last)
-            Case "LS,W"
-                lamp.DefaultGas = rest
-                Return Reply(code, "")
-            Case "LS,R"
-                Return Reply(code, lamp.DefaultGas)
-            Case "LV,W"
-                lamp.Version = rest
-                Return Reply(code, "")
-            Case "LV,R"
-                Return Reply(code, lamp.Version)
             Case "LE,W"
                 Lamps(lampNo) = New Lamp()
                 Return Reply(code, "")
         End Select
+        If lamp.Fields.ContainsKey(op) AndAlso fields(1) = "W" Then
+            lamp.Fields(op) = rest
+            Return Reply(code, "")
+        ElseIf lamp.Fields.ContainsKey(op) AndAlso fields(1) = "R" Then
+            Return Reply(code, lamp.Fields(op))
+        End If
         Return Reply(code, NAK)
     End Function
 End Module

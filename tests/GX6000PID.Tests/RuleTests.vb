@@ -95,4 +95,23 @@ Public Class RuleTests
         Assert.False(CheckSum(frame.Replace("003", "004")))
         Assert.False(CheckSum(body & "0"))
     End Sub
+
+    <Fact>
+    Public Sub GasDialogKeyFiltersHold()
+        Dim gas As New frmGas()
+        Dim press = Function(box As TextBox, handler As String, key As Char) As KeyPressEventArgs
+                        Dim e As New KeyPressEventArgs(key)
+                        Ui.CallPrivate(gas, handler, box, e)
+                        Return e
+                    End Function
+        Assert.Equal("A"c, press(gas.txtShortName, "txtShortName_KeyPress", "a"c).KeyChar)
+        gas.txtShortName.Text = "ABC"
+        Assert.True(press(gas.txtShortName, "txtShortName_KeyPress", "D"c).Handled)
+        Assert.True(press(gas.txtFactor, "txtFactor_KeyPress", "x"c).Handled)
+        gas.txtFactor.Text = "-"
+        Assert.False(press(gas.txtFactor, "txtFactor_KeyPress", "5"c).Handled)
+        Assert.Equal("", gas.txtFactor.Text)
+        gas.txtFactor.Text = "12.34"
+        Assert.True(press(gas.txtFactor, "txtFactor_KeyPress", "5"c).Handled)
+    End Sub
 End Class
