@@ -135,7 +135,7 @@ Public Class CommTests
     End Sub
 
     <Fact>
-    Public Sub DownloadRefusesAnOldRomAndBadReplies()
+    Public Sub DownloadRefusesAnOldRomBadRepliesAndSilence()
         Dim f As frmMain = Connect(romNo:="05605")
         f.btnPXL.PerformClick()
         Ui.Answer(Ui.Press("OK"))
@@ -151,7 +151,12 @@ Public Class CommTests
         Ui.Answer(Ui.Press("OK"))
         f.btnDownload.PerformClick()
 
-        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010}, Ui.Messages)
         Assert.Contains("LI,R,001", Said())
+        instrument.Kill()
+        instrument.WaitForExit()
+        Ui.Answer(Ui.Press("OK"))
+        f.btnDownload.PerformClick()
+
+        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010}, Ui.Messages)
     End Sub
 End Class
