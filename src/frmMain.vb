@@ -484,8 +484,7 @@ Public Class frmMain
         Dim ret As Boolean = False
         Dim GasName As String
 
-        Dim sGas(12) As String _
-        , j As Integer
+        Dim sGas(12) As String
 
         Try
             Dim fs As New FileStream(fname, FileMode.Create)
@@ -494,9 +493,7 @@ Public Class frmMain
             ' Fields 13 and 14 of the header carry the default gas's 1-based row position and the
             ' list version that OpenDataFile reads back.
             writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & (FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
-            j = 0
             For Each row In gridGasTable.Rows
-                j = j + 1
                 If IsEmptyRow(row) Then Continue For
                 ' Columns 1..12 run from gas name to ppm TWA. The status icon (0) and the Upload
                 ' flag (13) are not written.

@@ -48,10 +48,6 @@ Public Class CommTests
         Next
     End Sub
 
-    Private Shared Function Names(ByVal f As frmMain) As String
-        Return String.Join(",", f.gridGasTable.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(ColNumber.GasName).Value)))
-    End Function
-
     <Fact>
     Public Sub UploadIsReadBackAndCompared()
         Dim f As frmMain = Connect()
@@ -77,8 +73,8 @@ Public Class CommTests
         f.btnDownload.PerformClick()
 
         Assert.Equal(GX6000PID.My.Resources.STRING_009, Ui.Messages(1))
-        Assert.Equal("Chloroform,Formaldehyde,Isobutylene,Methanol,Methylene chloride", Names(f))
-        Assert.Equal("Formaldehyde,Isobutylene,Methylene chloride", String.Join(",", f.gridUsual.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(ColNumber.GasName).Value))))
+        Assert.Equal("Chloroform,Formaldehyde,Isobutylene,Methanol,Methylene chloride", ListTests.Names(f.gridGasTable))
+        Assert.Equal("Formaldehyde,Isobutylene,Methylene chloride", ListTests.Names(f.gridUsual))
         Assert.Equal("125", CStr(f.gridGasTable.Rows(4).Cells(ColNumber.PpmSTEL).Value))
         Assert.Equal("PUL-2026.12.01", g_ListVersion)
         Assert.Contains("SN-STANDIN-000000001", f.Text)

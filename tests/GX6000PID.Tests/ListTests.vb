@@ -19,7 +19,7 @@ Public Class ListTests
         row.Selected = True
     End Sub
 
-    Private Shared Function Names(ByVal grid As DataGridView) As String
+    Friend Shared Function Names(ByVal grid As DataGridView) As String
         Return String.Join(",", grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(ColNumber.GasName).Value)))
     End Function
 
