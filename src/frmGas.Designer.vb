@@ -269,7 +269,6 @@ Partial Class frmGas
         '
         'IDOK
         '
-        Me.IDOK.DialogResult = System.Windows.Forms.DialogResult.OK
         resources.ApplyResources(Me.IDOK, "IDOK")
         Me.IDOK.Name = "IDOK"
         Me.IDOK.UseVisualStyleBackColor = True

@@ -107,8 +107,7 @@ Public Class frmGas
     End Sub
 
     ''' <summary>
-    ''' IDOK closes the dialog with OK through its DialogResult, so every failed check must reset
-    ''' DialogResult to None to keep the dialog open.
+    ''' IDOK closes the dialog with OK only when every check passes; a failed check keeps it open.
     ''' </summary>
     Private Sub IDOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDOK.Click
         Dim ii As Integer
@@ -168,6 +167,7 @@ Public Class frmGas
 
             ' g_edit_sts is True only if some text box changed after loading.
             g_edit_sts = m_edited
+            Me.DialogResult = DialogResult.OK
         Else
             Me.DialogResult = DialogResult.None
         End If

@@ -760,7 +760,7 @@ Public Class frmMain
         tag = row.Tag
         If tag.valid And res = False Then
             tag.valid = False
-            row.Cells(0).Value = System.Drawing.SystemIcons.Warning
+            row.Cells(0).Value = System.Drawing.SystemIcons.Warning.ToBitmap()
             errCnt += 1
         ElseIf tag.valid = False And res = True Then
             tag.valid = True
@@ -1673,9 +1673,9 @@ Public Class frmMain
                 End If
 
                 tag = row.Tag
-                ' A row with the warning icon was counted in errCnt, so removing it lowers the
-                ' count.
-                If row.Cells(0).Value Is System.Drawing.SystemIcons.Warning Then
+                ' A row with the warning icon (valid flag False) was counted in errCnt, so
+                ' removing it lowers the count.
+                If Not tag.valid Then
                     errCnt -= 1
                 End If
                 gridGasTable.Rows.RemoveAt(gridGasTable.CurrentRow.Index)

@@ -118,10 +118,12 @@ Public Class ListTests
     <Fact>
     Public Sub GasDialogStoresCheckedValuesAndRefusesBadOnes()
         Dim f As frmMain = Ui.StartMain()
+        Dim kept As String = Nothing
         Dim edit = Sub(dialog As Form)
                        Dim gas As frmGas = CType(dialog, frmGas)
                        Assert.False(gas.txtGasName.Enabled)
                        gas.txtShortName.Text = "bz"
+                       gas.txtPis001_1stAlm.Text = "500"
                        gas.txtPis002_1stAlm.Text = "0.84"
                        gas.btnPis001_Stel.PerformClick()
                        gas.IDOK.PerformClick()
@@ -131,17 +133,28 @@ Public Class ListTests
                            CType(dialog, frmGas).IDOK.PerformClick()
                        End Sub
 
+        ' An invalid value, as a loaded list may hold: the row shows the warning, the count has it.
+        Dim row As DataGridViewRow = RowOf(f, "Benzene")
+        row.Cells(ColNumber.PpbAlarm1).Value = "1..5"
+        f.CheckValues(row)
+        Assert.IsAssignableFrom(Of Drawing.Image)(row.Cells(0).FormattedValue)
+        Assert.Equal(1, errCnt)
+
         Ui.Answer(edit)
         ClickCell(f, "gridGasTable_CellMouseDoubleClick", 1, "Benzene")
-        Dim row As DataGridViewRow = RowOf(f, "Benzene")
+        Assert.StartsWith("0 ", f.lblErrCnt.Text)
         Assert.Equal("BZ", row.Cells(ColNumber.ShortName).Value)
         Assert.Equal("0.8", row.Cells(ColNumber.PpmAlarm1).Value)
         Assert.Equal("-", row.Cells(ColNumber.PpbSTEL).Value)
         Assert.Equal("BZ", f.gridUsual.Rows(0).Cells(ColNumber.ShortName).Value)
 
-        Ui.Answer(badOrder, Ui.Press("OK"), Sub(dialog) CType(dialog, frmGas).IDCANCEL.PerformClick())
+        Ui.Answer(badOrder, Ui.Press("OK"), Sub(dialog)
+                                                kept = CType(dialog, frmGas).txtPis001_1stAlm.Text
+                                                CType(dialog, frmGas).IDCANCEL.PerformClick()
+                                            End Sub)
         ClickCell(f, "gridGasTable_CellMouseDoubleClick", 1, "Benzene")
         Assert.Equal(GX6000PID.My.Resources.STRING_022, Ui.Messages(0))
+        Assert.Equal("2000", kept)
         Assert.Equal("500", CStr(row.Cells(ColNumber.PpbAlarm1).Value))
     End Sub
 
@@ -178,12 +191,16 @@ Public Class ListTests
         Assert.True(RowOf(f, "Acetone").Cells(ColNumber.Upload).Value)
 
         nUserLevel = UserLevel.SuperUser
+        RowOf(f, "Styrene").Cells(ColNumber.Factor).Value = "abc"
+        f.CheckValues(RowOf(f, "Styrene"))
+        Assert.IsAssignableFrom(Of Drawing.Image)(RowOf(f, "Styrene").Cells(0).FormattedValue)
         SelectRow(f, "Styrene")
         Ui.CallPrivate(f, "ContextMenuStrip1_Opened", f.ContextMenuStrip1, EventArgs.Empty)
         Assert.True(f.mnuDelete.Enabled)
         Ui.Answer(Ui.Press("OK"))
         f.mnuDelete.PerformClick()
         Assert.Equal("Acetone,Benzene,Isobutylene,Toluene,Xylene", Names(f.gridGasTable))
+        Assert.StartsWith("0 ", f.lblErrCnt.Text)
     End Sub
 
     <Fact>
