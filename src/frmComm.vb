@@ -463,8 +463,9 @@ Public Class frmComm
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' The result is set here, on the form's thread: Mono closes a modal form as soon as its
-        ' result is set, and doing that from the worker's thread can leave the dialog open.
-        If e.Error Is Nothing Then Me.DialogResult = e.Result
+        ' result is set, and doing that from the worker's thread can leave the dialog open. A
+        ' worker that failed returns Cancel, not the previous run's result.
+        Me.DialogResult = If(e.Error Is Nothing, e.Result, DialogResult.Cancel)
         Me.Close()
     End Sub
 

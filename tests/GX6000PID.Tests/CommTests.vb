@@ -150,9 +150,12 @@ Public Class CommTests
         Assert.Contains("LI,R,001", Said())
         instrument.Kill()
         instrument.WaitForExit()
-        Ui.Answer(Ui.Press("OK"))
+        ' With no answer the ROM check fails, and each try ends in the download's own failure.
+        f.btnPXL.PerformClick()
+        Ui.Answer(Ui.Press("OK"), Ui.Press("OK"))
+        f.btnDownload.PerformClick()
         f.btnDownload.PerformClick()
 
-        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010}, Ui.Messages)
+        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010}, Ui.Messages)
     End Sub
 End Class
