@@ -490,9 +490,9 @@ Public Class frmMain
             Dim fs As New FileStream(fname, FileMode.Create)
             writer = New StreamWriter(fs, System.Text.Encoding.Default)
 
-            ' Fields 13 and 14 of the header carry the default gas's 1-based row position and the
-            ' list version that OpenDataFile reads back.
-            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & (FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
+            ' Fields 13 and 14 of the header carry the default gas's 1-based row position (0 when
+            ' there is none) and the list version that OpenDataFile reads back.
+            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & IIf(SelectedPID = 0, 0, FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
             For Each row In gridGasTable.Rows
                 If IsEmptyRow(row) Then Continue For
                 ' Columns 1..12 run from gas name to ppm TWA. The status icon (0) and the Upload
@@ -785,9 +785,11 @@ Public Class frmMain
             If row.Cells(ColNumber.Upload).Value = True Then al += 1
         Next
 
-        lblItemCnt.Text = CStr(al) & "/" & CStr(gridGasTable.RowCount) & " " & My.Resources.STRING_007
+        ' The new-row line (SuperUser) is not a gas.
+        Dim cnt As Integer = gridGasTable.RowCount - IIf(gridGasTable.AllowUserToAddRows, 1, 0)
+        lblItemCnt.Text = CStr(al) & "/" & CStr(cnt) & " " & My.Resources.STRING_007
         m_doNot = True
-        If al < gridGasTable.RowCount Then
+        If al < cnt Then
             chkAll.Checked = False
         Else
             chkAll.Checked = True
@@ -974,6 +976,7 @@ Public Class frmMain
             seqId = 1
             defExist = False
             defSelId = -1
+            Array.Clear(UsualDown, 0, UsualDown.Length)
 
             gridGasTable.Rows.Clear()
 

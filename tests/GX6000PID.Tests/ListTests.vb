@@ -74,6 +74,15 @@ Public Class ListTests
         f = Ui.StartMain(dir:=Environment.CurrentDirectory, level:=UserLevel.SuperUser)
         Dim tag As stTag = RowOf(f, "Toluene").Tag
         Assert.Equal(tag.id, g_SelectedPID)
+
+        ' A file of another layout is refused after the import has dropped the default gas.
+        File.WriteAllLines("other.txt", {"Name;Value"})
+        Ui.Answer(Ui.Choose(Path.GetFullPath("other.txt")), Ui.Press("No"), Ui.Press("OK"), Ui.Press("Yes"))
+        f.btnImport.PerformClick()
+        f.Close()
+        f = Ui.StartMain(dir:=Environment.CurrentDirectory, level:=UserLevel.SuperUser)
+        tag = RowOf(f, "Isobutylene").Tag
+        Assert.Equal(tag.id, g_SelectedPID)
     End Sub
 
     <Fact>
@@ -88,6 +97,7 @@ Public Class ListTests
         Assert.Equal("Acetone,Hexane,Isobutylene", Names(f.gridGasTable))
         Assert.Equal("300.0", RowOf(f, "Acetone").Cells(ColNumber.PpmAlarm1).Value)
         Assert.Equal("1.2", RowOf(f, "Acetone").Cells(ColNumber.Factor).Value)
+        Assert.Equal("", Names(f.gridUsual))
         Dim tag As stTag = RowOf(f, "Isobutylene").Tag
         Assert.Equal(tag.id, g_SelectedPID)
     End Sub
@@ -205,7 +215,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub UploadFlagsRefuseTheProtectedGases()
-        Dim f As frmMain = Ui.StartMain()
+        Dim f As frmMain = Ui.StartMain(UserLevel.SuperUser)
         SelectRow(f, "Styrene")
         f.mnuDefault.PerformClick()
 
