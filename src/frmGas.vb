@@ -168,8 +168,6 @@ Public Class frmGas
             ' g_edit_sts is True only if some text box changed after loading.
             g_edit_sts = m_edited
             Me.DialogResult = DialogResult.OK
-        Else
-            Me.DialogResult = DialogResult.None
         End If
 
     End Sub
