@@ -127,8 +127,8 @@ Module modApplication
 #Region "csv parser"
     ''' <summary>
     ''' Splits one CSV line, honouring double quotes and doubled "" inside them. For example,
-    ''' x,"1,2",y gives {"x", "1,2", "y"}, and a trailing comma adds a final empty field. The input
-    ''' must not be empty, because the first character is read unchecked.
+    ''' x,"1,2",y gives {"x", "1,2", "y"}, and a trailing comma adds a final empty field, after a
+    ''' quoted field too. An empty input gives one empty field.
     ''' </summary>
     Public Function SplitCsv(ByVal str As String) As String()
         Dim iPoint As String
@@ -140,7 +140,7 @@ Module modApplication
         ReDim ret(-1)
         s = str
         Do
-            If s.Chars(0) = """"c Then
+            If s <> "" AndAlso s.Chars(0) = """"c Then
                 s = s.Substring(1)
                 ' Starting at -2 makes the first search begin at index 0, and each later search
                 ' skips past a "" pair.

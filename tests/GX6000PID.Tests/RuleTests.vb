@@ -44,6 +44,7 @@ Public Class RuleTests
         Assert.Equal({"x", "1,2", "y"}, SplitCsv("x,""1,2"",y"))
         Assert.Equal({"a""b", "c"}, SplitCsv("""a""""b"",c"))
         Assert.Equal({"a", ""}, SplitCsv("a,"))
+        Assert.Equal({"a", "b", ""}, SplitCsv("a,""b"","))
         Assert.Equal({"a"}, SplitCsv("a,""b"))
     End Sub
 
