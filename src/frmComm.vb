@@ -288,6 +288,7 @@ Public Class frmComm
         Catch ex As Exception
             MsgBox(ex.StackTrace)
             MsgBox(ex.Message)
+            cmdResult = False
         End Try
         Return cmdResult
     End Function
@@ -432,8 +433,9 @@ Public Class frmComm
 
         Dim resultStr As String = "   -1"
 
+        ' A failed read returns "   -1", which fails every ROM check.
         If SendCommandP("VP,R,", resultStr) = False Then
-            resultStr = "   -1"
+            Return "   -1"
         End If
 
         ' Characters 11–15 (1-based), the five-digit ROM number.

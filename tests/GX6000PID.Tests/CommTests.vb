@@ -143,6 +143,12 @@ Public Class CommTests
         Assert.True(SendCommand("LN,W,A009" & String.Concat(Enumerable.Repeat(",****", 25)), reply))
         Ui.Answer(Ui.Press("OK"))
         f.btnDownload.PerformClick()
+        ' A default-gas slot beyond the favourites: the error is shown and the download fails.
+        Assert.True(SendCommand("LS,W,0,031", reply))
+        Ui.Answer(Ui.Press("OK"), Ui.Press("OK"), Ui.Press("OK"))
+        f.btnDownload.PerformClick()
+        Assert.Equal(GX6000PID.My.Resources.STRING_010, Ui.Messages.Last())
+        Ui.Messages.RemoveRange(2, 3)
         Assert.True(SendCommand("LN,W,A001", reply))
         Ui.Answer(Ui.Press("OK"))
         f.btnDownload.PerformClick()
@@ -150,12 +156,12 @@ Public Class CommTests
         Assert.Contains("LI,R,001", Said())
         instrument.Kill()
         instrument.WaitForExit()
-        ' With no answer the ROM check fails, and each try ends in the download's own failure.
+        ' With no answer the ROM check fails, and each try refuses the download.
         f.btnPXL.PerformClick()
         Ui.Answer(Ui.Press("OK"), Ui.Press("OK"))
         f.btnDownload.PerformClick()
         f.btnDownload.PerformClick()
 
-        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010}, Ui.Messages)
+        Assert.Equal({GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_010, GX6000PID.My.Resources.STRING_030, GX6000PID.My.Resources.STRING_030}, Ui.Messages)
     End Sub
 End Class
