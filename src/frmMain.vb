@@ -1201,6 +1201,7 @@ Public Class frmMain
         Dim jj As Integer
         Dim num As Integer
         Dim tag As stTag
+        Dim iblRow As DataGridViewRow = Nothing
 
         Try
             ' grup and grupCnt get 27 slots (0..26), but only 0..25 are used.
@@ -1254,7 +1255,10 @@ Public Class frmMain
                             str &= CStr(row.Cells(1).Value).PadRight(48)
                             liwStr(liwCnt - 1) = str
                             grupCnt(grupIdx) += 1
-                            If row.Cells(1).Value = ISOBUTYLENE Then iblNum = liwCnt
+                            If row.Cells(1).Value = ISOBUTYLENE Then
+                                iblNum = liwCnt
+                                iblRow = row
+                            End If
                             tag = row.Tag
                             ' tag.num records the number the gas gets on the instrument. The LU,W
                             ' line and UsualDown use it.
@@ -1285,20 +1289,23 @@ Public Class frmMain
             lnwStr = str
 
             str = CMDeV("LU,W")
-            ' With no favourites, the row at position iblNum is added as the only one, so LU,W
-            ' always carries an entry.
+            ' With no favourites, Isobutylene (number iblNum, 000 when it is not uploaded) is added
+            ' as the only one, so LU,W always carries an entry.
             If gridUsual.Rows.Count = 0 Then
                 str &= "," & CStr(iblNum).PadLeft(3, "0"c)
-                gridGasTable.Rows(iblNum - 1).Selected = True
-                tag = gridGasTable.Rows(iblNum - 1).Tag
+                If iblRow IsNot Nothing Then
+                    ' Only Isobutylene's row is selected, so the add takes no other row.
+                    gridGasTable.ClearSelection()
+                    iblRow.Selected = True
 
-                Dim e As object = Nothing
-                Dim ea As System.EventArgs = Nothing
-                btnAdd_Click(e, ea)
+                    Dim e As object = Nothing
+                    Dim ea As System.EventArgs = Nothing
+                    btnAdd_Click(e, ea)
 
-                gridGasTable.Rows(iblNum - 1).Selected = False
+                    iblRow.Selected = False
+                End If
 
-                UsualDown(0) = tag.num
+                UsualDown(0) = iblNum
                 i = 1
             Else
                 i = 0

@@ -50,7 +50,7 @@ Public Class CommTests
 
     <Fact>
     Public Sub UploadIsReadBackAndCompared()
-        Dim f As frmMain = Connect()
+        Dim f As frmMain = Connect(level:=UserLevel.SuperUser)
 
         Ui.Answer(Ui.Press("OK"))
         f.btnUpload.PerformClick()
@@ -58,6 +58,17 @@ Public Class CommTests
         Assert.Equal({GX6000PID.My.Resources.STRING_011}, Ui.Messages)
         Assert.Contains("LI,W,006,XYL,00046,C8H10", Said())
         Assert.False(File.Exists("Upload.tmp"))
+
+        ' No favourites, and a gas numbered last that sorts first: Isobutylene alone (002) becomes
+        ' the favourite, whatever row the user had selected.
+        File.WriteAllLines("free.csv", {"Gas name,Formula,CAS number,Factor", "2-Butanone,C4H8O,78-93-3,0.9", "Benzene,C6H6,71-43-2,0.5"})
+        Ui.Answer(Ui.Choose(Path.GetFullPath("free.csv")), Ui.Press("No"), Ui.Press("OK"))
+        f.btnImport.PerformClick()
+        f.gridGasTable.Rows(0).Selected = True
+        f.btnUpload.PerformClick()
+
+        Assert.Equal(GX6000PID.My.Resources.STRING_011, Ui.Messages(2))
+        Assert.Equal("Isobutylene", ListTests.Names(f.gridUsual))
     End Sub
 
     <Fact>
