@@ -516,6 +516,7 @@ Public Class frmMain
 
         Catch ex As Exception
             ret = False
+            If writer IsNot Nothing Then writer.Close()
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace,  My.Resources.STRING_001, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -579,6 +580,8 @@ Public Class frmMain
             End If
         Catch Ex As Exception
             MessageBox.Show(Ex.Message, My.Resources.STRING_001, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If StreamReader IsNot Nothing Then StreamReader.Close()
         End Try
 
     End Sub
@@ -838,6 +841,7 @@ Public Class frmMain
             Catch ex As Exception
                 MessageBox.Show(ex.Message, My.Resources.STRING_001, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
+                If StreamReader IsNot Nothing Then StreamReader.Close()
                 FileIO.FileSystem.DeleteFile("tmp.tmp")
             End Try
         Else
@@ -1013,6 +1017,7 @@ Public Class frmMain
             DispErrCnt()
             gridGasTable.Sort(gridGasTable.Columns(ColNumber.GasName), ListSortDirection.Ascending)
         Catch ex As Exception
+            StreamReader.Close()
             MsgBox(ex.StackTrace)
         End Try
 
@@ -1148,7 +1153,10 @@ Public Class frmMain
                         setUsual()
 
                     Catch ex As Exception
+                        MessageBox.Show(ex.Message, My.Resources.STRING_001, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Return
                     Finally
+                        If reader IsNot Nothing Then reader.Close()
                         ' Download.tmp is kept with /DE for inspection.
                         If Not g_DevEnv Then
                             FileIO.FileSystem.DeleteFile("Download.tmp")
@@ -1688,7 +1696,7 @@ Public Class frmMain
                 If Not tag.valid Then
                     errCnt -= 1
                 End If
-                gridGasTable.Rows.RemoveAt(gridGasTable.CurrentRow.Index)
+                gridGasTable.Rows.Remove(row)
                 idx = FindUsualItem(tag.id)
                 If idx >= 0 Then
                     gridUsual.Rows.RemoveAt(idx)
