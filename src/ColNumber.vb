@@ -1,5 +1,5 @@
 ''' <summary>
-''' GasName to ppmTwa follow the CsvHeader2 column order, and Count stays last as the member count.
+''' GasName to PpmTWA follow the CsvHeader2 column order, and Count stays last as the member count.
 ''' </summary>
 Friend Enum ColNumber
     Status
@@ -9,12 +9,12 @@ Friend Enum ColNumber
     ShortName
     PpbAlarm1
     PpbAlarm2
-    ppbStel
-    ppbTwa
+    PpbSTEL
+    PpbTWA
     PpmAlarm1
     PpmAlarm2
-    ppmStel
-    ppmTwa
+    PpmSTEL
+    PpmTWA
     Upload
     Count
 End Enum

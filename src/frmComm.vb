@@ -71,12 +71,12 @@ Public Class frmComm
                 sendCnt = 1
                 ' The check fails when the ROM number is below 05606. Both sides are compared as
                 ' integers, so leading zeros do not matter.
-                If CInt(CommRomNo()) < CInt("05606") Then
+                If CInt(CommRomNo()) < CInt(GX6000PNO10eV) Then
                     cmdResult = False
                 End If
             Case CommFunc.RomNo11eV
                 sendCnt = 1
-                If CInt(CommRomNo()) < CInt("05861") Then
+                If CInt(CommRomNo()) < CInt(GX6000PNO11eV) Then
                     cmdResult = False
                 End If
             Case CommFunc.Download
@@ -167,7 +167,7 @@ Public Class frmComm
                     sum += usualCnt(gasNo)
                     packetLen += 5
                     gasNo += 1
-                Loop Until gasNo > 25
+                Loop Until gasNo > maxGrpCnt - 1
             End If
 
             'Read Zero
@@ -193,7 +193,7 @@ Public Class frmComm
 
                         packetLen += 4
                         step1 += 1
-                    Loop Until step1 > 29
+                    Loop Until step1 > maxUsualCnt - 1
                 End If
             End If
 
@@ -261,7 +261,7 @@ Public Class frmComm
                 Dim fs As FileStream = New FileStream("Download.tmp", FileMode.Create)
                 Dim writer As StreamWriter = New StreamWriter(fs, Encoding.Default)
 
-                writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & g_SelectedPID & "," & g_ListVersion)
+                writer.WriteLine(CsvHeader2 & "," & g_SelectedPID & "," & g_ListVersion)
 
                 ' 5 list reads already done + sum record reads + the IN read. Example: sum = 20
                 ' gives 26.
@@ -302,7 +302,7 @@ Public Class frmComm
         Dim ret As String
 
         ret = "0"
-        For i = 0 To 29
+        For i = 0 To maxUsualCnt - 1
             If UsualDown(i) = no Then
                 ret = CStr(i + 1)
                 Exit For
@@ -339,7 +339,7 @@ Public Class frmComm
             Else
                 num = defSelNum
             End If
-            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & num & "," & g_ListVersion)
+            writer.WriteLine(CsvHeader2 & "," & num & "," & g_ListVersion)
 
             For i = 0 To liwCnt - 1
                 If SendCommandP(liwStr(i), resultStr) = False Or CheckSum(resultStr) = False Or GetCmdData(resultStr) = Chr(21) Then
@@ -519,8 +519,8 @@ Public Class frmComm
             strDataAry(2) = CStr(CDbl(Trim(strData(2))) / 100)
             strDataAry(3) = Trim(strData(1))
             For i = 4 To 11
-                If Trim(strData(i)) = "*****" Then
-                    strDataAry(i) = "-"
+                If Trim(strData(i)) = DisableCmdVal Then
+                    strDataAry(i) = DisableVal
                 Else
                     strDataAry(i) = Trim(strData(i))
                     If IsNumeric(strDataAry(i)) Then

@@ -10,8 +10,7 @@ Public Class frmGas
     ''' counts only the user's own changes.
     ''' </summary>
     Private Sub frmGas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Text box at index i reads and writes column i + 1 of frmMain.rowGasValues, so index 11
-        ' maps to column 12 (itemCnt).
+        ' Text box at index i reads and writes column i + 1 of frmMain.rowGasValues.
         nums(0) = 1
         nums(1) = 2
         nums(2) = 3
@@ -23,7 +22,7 @@ Public Class frmGas
         nums(8) = 9
         nums(9) = 10
         nums(10) = 11
-        nums(11) = itemCnt
+        nums(11) = 12
         txts(0) = txtGasName
         txts(1) = txtFormula
         txts(2) = txtFactor
@@ -91,8 +90,8 @@ Public Class frmGas
         End If
 
         '' ADD Merge 6.6 20080714 START
-        If nUserLevel >= 3 Then
-            ' Name, formula and factor can be edited only at user level 3 or above.
+        If nUserLevel >= UserLevel.SuperUser Then
+            ' Name, formula and factor can be edited only by SuperUser.
             txtGasName.Enabled = True
             txtFormula.Enabled = True
             txtFactor.Enabled = True
@@ -138,9 +137,8 @@ Public Class frmGas
 
         'Bug #29512 Merge 6.4.2 Start
         For Each row As DataGridViewRow In frmMain.gridGasTable.Rows
-            ' The row being edited is skipped so it can keep its own name; cell 1 is compared with
-            ' the gas name.
-            If row.Index <> frmMain.editRowIndex And txtGasName.Text = row.Cells.Item(1).Value Then
+            ' The row being edited is skipped so it can keep its own name.
+            If row.Index <> frmMain.editRowIndex And txtGasName.Text = row.Cells(ColNumber.GasName).Value Then
                 txtGasName.Focus()
                 MessageBox.Show(My.Resources.STRING_016, My.Resources.STRING_003, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 allOK = False
@@ -161,7 +159,7 @@ Public Class frmGas
             frmMain.rowGasValues(9) = txtPis002_1stAlm.Text
             frmMain.rowGasValues(10) = txtPis002_2ndAlm.Text
             frmMain.rowGasValues(11) = txtPis002_Stel.Text
-            frmMain.rowGasValues(itemCnt) = txtPis002_Twa.Text
+            frmMain.rowGasValues(12) = txtPis002_Twa.Text
             ' Column 13 is set True on every accepted save.
             frmMain.rowGasValues(13) = True
 

@@ -39,11 +39,11 @@ Public Class frmMain
     ''' <summary>
     ''' Cells 0..13 of the row being edited. frmGas reads and changes it.
     ''' </summary>
-    Public rowGasValues(13) As Object
+    Public rowGasValues(ColNumber.Upload) As Object
 
     Private Function IsIncludeIsobutylene(ByRef rows As DataGridViewSelectedRowCollection) As Boolean
         For Each row As DataGridViewRow In rows
-            If row.Cells(1).Value = ISOBUTYLENE Then
+            If row.Cells(ColNumber.GasName).Value = ISOBUTYLENE Then
                 Return True
             End If
         Next
@@ -126,7 +126,7 @@ Public Class frmMain
     
         If gridGasTable.SelectedRows.Count = 0 Then
             sw = False
-        ElseIf gridGasTable.SelectedRows.Count + gridUsual.Rows.Count > 30 Then
+        ElseIf gridGasTable.SelectedRows.Count + gridUsual.Rows.Count > maxUsualCnt Then
             sw = False
         Else
             sw = True
@@ -224,7 +224,7 @@ Public Class frmMain
             gridGasTable.AllowUserToAddRows = True
             gridGasTable.AllowUserToDeleteRows = True
             txtDataVersion.ReadOnly = False
-            TitleStr = "GX-6000 PID Gas List Editor (Pno.*****)"
+            TitleStr = TITLE & " (Pno.*****)"
         ElseIf nUserLevel >= UserLevel.Seizo Then
             btnExport.Visible = False
             btnImport.Visible = False
@@ -237,16 +237,16 @@ Public Class frmMain
             ContextMenuStrip1.Items.Clear()
             ' Mono opens an empty menu (and raises Opened for it), so the grid gets none.
             gridGasTable.ContextMenuStrip = Nothing
-            TitleStr = "GX-6000 PID Gas List Editor (Pno.07146)"
+            TitleStr = TITLE & " (Pno." & PNO & ")"
         Else
             cntnRight.Panel1.Enabled = True
             gridGasTable.AllowUserToAddRows = False
             gridGasTable.AllowUserToDeleteRows = False
             txtDataVersion.ReadOnly = True
             If My.Resources.STRING_000 = "EN" Then
-                TitleStr = "GX-6000 PID Gas List Editor (Pno.07147)"
+                TitleStr = TITLE & " (Pno." & PNO_USER_EN & ")"
             Else
-                TitleStr = "GX-6000 PID Gas List Editor (Pno.07146)"
+                TitleStr = TITLE & " (Pno." & PNO_USER_JP & ")"
             End If
         End If
 
@@ -364,8 +364,8 @@ Public Class frmMain
                 If ans = MsgBoxResult.Yes Then
                     For i = 0 To grid.RowCount - 1
                         For j = 0 To gridGasTable.RowCount - 1
-                            If gridGasTable(1, j).Value = grid(1, i).Value Then
-                                For k = 4 To grid.ColumnCount - 1
+                            If gridGasTable(ColNumber.GasName, j).Value = grid(ColNumber.GasName, i).Value Then
+                                For k = ColNumber.ShortName To grid.ColumnCount - 1
                                     gridGasTable(k, j).Value = grid(k, i).Value
                                 Next
                                 Exit For
@@ -492,7 +492,7 @@ Public Class frmMain
 
             ' Fields 13 and 14 of the header carry the default gas's 1-based row position (0 when
             ' there is none) and the list version that OpenDataFile reads back.
-            writer.WriteLine("Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA," & IIf(SelectedPID = 0, 0, FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
+            writer.WriteLine(CsvHeader2 & "," & IIf(SelectedPID = 0, 0, FindGasTableItem(SelectedPID) + 1) & "," & DataVersion)
             For Each row In gridGasTable.Rows
                 If IsEmptyRow(row) Then Continue For
                 ' Columns 1..12 run from gas name to ppm TWA. The status icon (0) and the Upload
@@ -554,7 +554,7 @@ Public Class frmMain
 
             ' InStr = 1 means the line starts with the header. Fields 13 and 14 that follow hold
             ' the default PID and the list version.
-            If InStr(value, "Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA") = 1 Then
+            If InStr(value, CsvHeader2) = 1 Then
 
                 If nUserLevel >= UserLevel.SuperUser Then
                     Dim list() As String = SplitCsv(value)
@@ -569,7 +569,7 @@ Public Class frmMain
                 Else
                     MessageBox.Show(My.Resources.STRING_005)
                 End If
-            ElseIf value = "Gas name,Formula,CAS number,Factor" Then
+            ElseIf value = CsvHeader Then
                 If nUserLevel >= UserLevel.SuperUser Then
                     OpenFreeCsvFile(StreamReader, line)
                 Else
@@ -595,8 +595,8 @@ Public Class frmMain
 
         Try
             For Each cell In row.Cells
-                If cell.ColumnIndex = 0 Then Continue For
-                If cell.ColumnIndex = 13 Then Continue For
+                If cell.ColumnIndex = ColNumber.Status Then Continue For
+                If cell.ColumnIndex = ColNumber.Upload Then Continue For
                 If CStr(cell.Value) <> "" Then Return False
             Next
         Catch ex As Exception
@@ -763,11 +763,11 @@ Public Class frmMain
         tag = row.Tag
         If tag.valid And res = False Then
             tag.valid = False
-            row.Cells(0).Value = System.Drawing.SystemIcons.Warning.ToBitmap()
+            row.Cells(ColNumber.Status).Value = System.Drawing.SystemIcons.Warning.ToBitmap()
             errCnt += 1
         ElseIf tag.valid = False And res = True Then
             tag.valid = True
-            row.Cells(0).Value = My.Resources.Empty
+            row.Cells(ColNumber.Status).Value = My.Resources.Empty
             errCnt -= 1
         End If
 
@@ -826,7 +826,7 @@ Public Class frmMain
                     If value(0) <> ";" Then Exit While
                 End While
 
-                If InStr(value, "Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA") = 1 Then
+                If InStr(value, CsvHeader2) = 1 Then
                     Dim list() As String = SplitCsv(value)
                     g_SelectedPID = list(12)
                     ' An encrypted list must carry the version field. A 13-field header throws
@@ -863,7 +863,7 @@ Public Class frmMain
             seqId = 1
             errCnt = 0
             gridGasTable.Rows.Clear()
-            For i = 0 To 29
+            For i = 0 To maxUsualCnt - 1
                 UsualDown(i) = 0
             Next
             chkAll.Checked = True
@@ -992,9 +992,9 @@ Public Class frmMain
                 If value.Length <> 4 Then Continue While
                 If value(0) = "" Then Continue While
                 row = AddGridRow()
-                row.Cells(1).Value = value(0)
-                row.Cells(2).Value = value(1)
-                row.Cells(3).Value = value(3)
+                row.Cells(ColNumber.GasName).Value = value(0)
+                row.Cells(ColNumber.Formula).Value = value(1)
+                row.Cells(ColNumber.Factor).Value = value(3)
                 tag = row.Tag
                 tag.valid = CheckValues(row, True)
                 row.Tag = tag
@@ -1007,8 +1007,8 @@ Public Class frmMain
             ' If the file has no Isobutylene it is added, so there is always a default gas.
             If defExist = False Then
                 row = AddGridRow()
-                row.Cells(1).Value = ISOBUTYLENE
-                row.Cells(2).Value = "C4H8"
+                row.Cells(ColNumber.GasName).Value = ISOBUTYLENE
+                row.Cells(ColNumber.Formula).Value = "C4H8"
                 SetDefSel(row)
             End If
 
@@ -1061,10 +1061,10 @@ Public Class frmMain
 
     Private Function gridCellFormatting(ByRef cell As DataGridViewCell) As Boolean
         Select Case cell.ColumnIndex
-            Case 5,6,7,8
+            Case ColNumber.PpbAlarm1, ColNumber.PpbAlarm2, ColNumber.PpbSTEL, ColNumber.PpbTWA
                 cell.Style.BackColor = Color.FromArgb(208,255,255)
                 Return True
-            Case 9,10,11,12
+            Case ColNumber.PpmAlarm1, ColNumber.PpmAlarm2, ColNumber.PpmSTEL, ColNumber.PpmTWA
                 cell.Style.BackColor = Color.FromArgb(255,255,208)
                 Return True
             Case Else
@@ -1183,7 +1183,7 @@ Public Class frmMain
         gridUsual.Rows.Clear()
         gridGasTable.ClearSelection()
  
-        For i = 0 To 29
+        For i = 0 To maxUsualCnt - 1
             If UsualDown(i) <= 0 Then Continue For
             If UsualDown(i) > gridGasTable.Rows.Count Then Continue For
             rowIdx = FindGasTableItem(UsualDown(i))
@@ -1213,8 +1213,8 @@ Public Class frmMain
 
         Try
             ' grup and grupCnt get 27 slots (0..26), but only 0..25 are used.
-            ReDim grup(26)
-            ReDim grupCnt(26)
+            ReDim grup(maxGrpCnt)
+            ReDim grupCnt(maxGrpCnt)
             liwCnt = 0
             grupIdx = 0
             iblNum = 0
@@ -1228,42 +1228,42 @@ Public Class frmMain
                 grup(grupIdx) = Chr(num)
                 grupCnt(grupIdx) = 0
                 For Each row In gridGasTable.Rows
-                    If CheckValues(row, False) And row.Cells(13).Value = True Then
+                    If CheckValues(row, False) And row.Cells(ColNumber.Upload).Value = True Then
                         ' The pass for "Z" (num = 90) also takes every gas whose name does not
                         ' start with a letter, so those are numbered last.
-                        If CStr(row.Cells(1).Value).Chars(0) = grup(grupIdx) Or (num = 90 And Not IsAlphabet(CStr(row.Cells(1).Value).Chars(0))) Then
+                        If CStr(row.Cells(ColNumber.GasName).Value).Chars(0) = grup(grupIdx) Or (num = 90 And Not IsAlphabet(CStr(row.Cells(ColNumber.GasName).Value).Chars(0))) Then
                             liwCnt += 1
                             ' Factor is sent in hundredths. Example: 1.25 becomes 125 and is sent
                             ' as "00125"; CheckCellValue keeps it at or below 65530.
-                            val = Decimal.Round(CDbl(row.Cells(3).Value) * 100)
+                            val = Decimal.Round(CDbl(row.Cells(ColNumber.Factor).Value) * 100)
                             str = CMDeV("LI,W,")
                             str &= CStr(liwCnt).PadLeft(3, "0"c)
                             str &= ","
                             ' Fixed widths: short name 3, formula 10, gas name 48. These match the
                             ' MaxInputLength of the columns, so padding never has to cut.
-                            str &= CStr(row.Cells(4).Value).PadRight(3)
+                            str &= CStr(row.Cells(ColNumber.ShortName).Value).PadRight(3)
                             str &= ","
                             str &= CStr(val).PadLeft(5, "0"c)
                             str &= ","
-                            str &= CStr(row.Cells(2).Value).PadRight(10)
+                            str &= CStr(row.Cells(ColNumber.Formula).Value).PadRight(10)
 
-                            For jj = 5 To 12
+                            For jj = ColNumber.PpbAlarm1 To ColNumber.PpmTWA
                                 str &= ","
                                 ' "-" (no alarm) is sent as "*****". Other values are zero-padded
                                 ' to 5 characters. Example: "5.00" becomes "05.00", "400.0" stays
                                 ' as is.
-                                If CStr(row.Cells(jj).Value) = "-" Then
-                                    str &= "*****"
+                                If CStr(row.Cells(jj).Value) = DisableVal Then
+                                    str &= DisableCmdVal
                                 Else
                                     str &= CStr(row.Cells(jj).Value).PadLeft(5, "0"c)
                                 End If
                             Next
 
                             str &= ","
-                            str &= CStr(row.Cells(1).Value).PadRight(48)
+                            str &= CStr(row.Cells(ColNumber.GasName).Value).PadRight(48)
                             liwStr(liwCnt - 1) = str
                             grupCnt(grupIdx) += 1
-                            If row.Cells(1).Value = ISOBUTYLENE Then
+                            If row.Cells(ColNumber.GasName).Value = ISOBUTYLENE Then
                                 iblNum = liwCnt
                                 iblRow = row
                             End If
@@ -1287,7 +1287,7 @@ Public Class frmMain
             ' Example: with 3 gases under A and 12 under B this starts "LN,W,A003,B012". The
             ' remaining 24 slots are ",****".
             str = CMDeV("LN,W")
-            For i = 0 To 25
+            For i = 0 To maxGrpCnt - 1
                 If grupCnt(i) = 0 Then
                     str &= ",****"
                 Else
@@ -1329,7 +1329,7 @@ Public Class frmMain
                 Next
             End If
             ' Fills the line up to 30 slots with ",000" and clears the matching UsualDown entries.
-            Do While i < 30
+            Do While i < maxUsualCnt
                 str &= ",000"
                 UsualDown(i) = 0
                 i += 1
@@ -1608,7 +1608,7 @@ Public Class frmMain
             editRowIndex = gridGasTable.CurrentRow.Index
         End If
     
-        For i = 0 To 13
+        For i = 0 To ColNumber.Upload
             rowGasValues(i) = gridGasTable.Rows(editRowIndex).Cells(i).Value
         Next
 
@@ -1631,7 +1631,7 @@ Public Class frmMain
                 CheckValues(row, True)
                 ' Picks up the status icon set by CheckValues, so the favourite copy shows the
                 ' same state.
-                rowGasValues(0) = row.Cells(0).Value
+                rowGasValues(ColNumber.Status) = row.Cells(ColNumber.Status).Value
                 tag = row.Tag
                 idx = FindUsualItem(tag.id)
                 If idx >= 0 Then
@@ -1659,7 +1659,7 @@ Public Class frmMain
             ContextMenuStrip1.Items("mnuEdit").Enabled = True
             ContextMenuStrip1.Items("mnuDelete").Enabled = True
             ContextMenuStrip1.Items("mnuDefault").Enabled = True
-            If gridGasTable.SelectedRows(0).Cells(1).Value = ISOBUTYLENE Then
+            If gridGasTable.SelectedRows(0).Cells(ColNumber.GasName).Value = ISOBUTYLENE Then
                 ContextMenuStrip1.Items("mnuDelete").Enabled = False
             End If
             tag = gridGasTable.SelectedRows(0).Tag
@@ -1905,7 +1905,7 @@ Public Class frmMain
             Else
                 tag = gridGasTable.Rows(e.RowIndex).Tag
                 If g_SelectedPID <> tag.id Then
-                    If gridGasTable(1, e.RowIndex).Value <> ISOBUTYLENE Then
+                    If gridGasTable(ColNumber.GasName, e.RowIndex).Value <> ISOBUTYLENE Then
                         idx = FindUsualItem(tag.id)
                         If idx >= 0 Then
                             MsgBox(My.Resources.STRING_026, MsgBoxStyle.Information)
@@ -1936,12 +1936,12 @@ Public Class frmMain
             tag = row.Tag
             idx = FindUsualItem(tag.id)
             If idx < 0 Then
-                If row.Cells(1).Value <> ISOBUTYLENE AndAlso g_SelectedPID <> tag.id Then
+                If row.Cells(ColNumber.GasName).Value <> ISOBUTYLENE AndAlso g_SelectedPID <> tag.id Then
                     cf = True
                 End If
             End If
             If dispSw OrElse cf Then
-                row.Cells(13).Value = dispSw
+                row.Cells(ColNumber.Upload).Value = dispSw
             End If
         Next
         If dispSw = False Then

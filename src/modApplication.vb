@@ -53,7 +53,7 @@ Module modApplication
     Public luwStr As String
     Public Const CsvHeader As String = "Gas name,Formula,CAS number,Factor"
     ''' <summary>
-    ''' Twelve columns in the same order as ColNumber.GasName through ColNumber.ppmTwa.
+    ''' Twelve columns in the same order as ColNumber.GasName through ColNumber.PpmTWA.
     ''' </summary>
     Public Const CsvHeader2 As String = "Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA"
     Public Const GX6000PNO10eV As String = "05606"
