@@ -315,8 +315,6 @@ Public Class frmComm
 
         Dim i As Integer
 
-        Dim gasName(26) As Char
-        Dim usualCnt(26) As Integer
         Dim resultStr As String = ""
         Dim cmdResult As Boolean
         Dim num As Integer
@@ -548,19 +546,16 @@ Public Class frmComm
         Dim str1, str2 As String
         Dim dat1(), dat2() As String
         Dim errCnt As Integer = 0
-        Dim cnt As Integer
         Dim i As Integer
 
         Dim sr1 As New StreamReader(fn1, Encoding.Default)
         Dim sr2 As New StreamReader(fn2, Encoding.Default)
         Try
-            cnt = 0
             Do While sr1.EndOfStream = False
                 str1 = sr1.ReadLine()
                 dat1 = SplitCsv(str1)
                 str2 = sr2.ReadLine()
                 dat2 = SplitCsv(str2)
-                cnt = cnt + 1
                 For i = 0 To dat1.Length - 1
                     If (IsNumeric(dat1(i)) AndAlso IsNumeric(dat2(i))) Then
                         If (Val(dat1(i)) <> Val(dat2(i))) Then

@@ -1133,7 +1133,6 @@ Public Class frmMain
                         reader = New StreamReader("Download.tmp", System.Text.Encoding.Default)
 
                         lineNum = 0
-                        value = ""
                         value = reader.ReadLine()
                         list = SplitCsv(value)
                         g_SelectedPID = list(12)
@@ -1177,8 +1176,6 @@ Public Class frmMain
     ''' </summary>
     Private Sub setUsual()
         Dim row As DataGridViewRow, i As Integer, rowIdx As Integer
-        Dim e As object = Nothing
-        Dim ea As System.EventArgs = Nothing
 
         gridUsual.Rows.Clear()
         gridGasTable.ClearSelection()
@@ -1189,7 +1186,7 @@ Public Class frmMain
             rowIdx = FindGasTableItem(UsualDown(i))
             gridGasTable.Rows(rowIdx).Selected = True
 
-            btnAdd_Click(e, ea)
+            btnAdd_Click(Nothing, Nothing)
 
             gridGasTable.Rows(rowIdx).Selected = False
         Next
@@ -1306,9 +1303,7 @@ Public Class frmMain
                     gridGasTable.ClearSelection()
                     iblRow.Selected = True
 
-                    Dim e As object = Nothing
-                    Dim ea As System.EventArgs = Nothing
-                    btnAdd_Click(e, ea)
+                    btnAdd_Click(Nothing, Nothing)
 
                     iblRow.Selected = False
                 End If
@@ -1958,10 +1953,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub btneVselect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPGL.Click, btnPUL.Click, btnPXL.Click
         Dim path As String
-        Dim nowBtn As String
         Dim dublSel As Boolean, cf As Boolean
-
-        nowBtn = g_eV
 
         If nUserLevel <> UserLevel.Seizo Then
             dublSel = False

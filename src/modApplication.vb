@@ -159,7 +159,7 @@ Module modApplication
                 If s = "" Then Exit Do
                 ' Text after a closing quote that does not start with a comma ends parsing, and
                 ' the rest is ignored.
-                If CChar(s.Chars(0)) <> ","c Then Exit Do
+                If s.Chars(0) <> ","c Then Exit Do
                 s = s.Substring(1)
             Else
                 lPoint = s.IndexOf(",")
