@@ -124,15 +124,15 @@ Public Class frmComm
     Private Function CommDownload() As Boolean
 
         ' 27 slots, but the loop below fills at most 26 (indices 0–25).
-        Dim gasName(26) As Char
-        Dim usualCnt(26) As Integer
+        Dim grp(maxGrpCnt) As Char
+        Dim grpCnt(maxGrpCnt) As Integer
         Dim resultStr As String = ""
         Dim packetData As String
-        Dim packetLen As Integer  'パケットデータ長
+        Dim packetPos As Integer  'パケットデータ位置
         Dim cmdResult As Boolean
         Dim readGas As Integer
-        Dim gasNo As Integer
-        Dim step1, step2, step3 As Integer
+        Dim grpIdx As Integer
+        Dim usualIdx, lastIdx, recNo As Integer
         Dim gas As Integer
         Dim sum As Integer
 
@@ -146,28 +146,28 @@ Public Class frmComm
                 sum = 0
                 ' Field k starts at 9 + 5k: a comma, one name character and three digits. The loop
                 ' stops after 26 fields or at a "*" "***" terminator.
-                packetLen = 9
-                gasNo = 0
+                packetPos = 9
+                grpIdx = 0
                 Do
-                    If resultStr.Chars(packetLen) <> "," Then
+                    If resultStr.Chars(packetPos) <> "," Then
                         cmdResult = False
                         Exit Do
                     End If
-                    gasName(gasNo) = resultStr.Chars(packetLen + 1)
-                    packetData = resultStr.Substring(packetLen + 2, &H3)
-                    If gasName(gasNo) = "*" And packetData = "***" Then
+                    grp(grpIdx) = resultStr.Chars(packetPos + 1)
+                    packetData = resultStr.Substring(packetPos + 2, &H3)
+                    If grp(grpIdx) = "*" And packetData = "***" Then
                         Exit Do
                     End If
                     If IsNumeric(packetData) = False Then
                         cmdResult = False
                         Exit Do
                     End If
-                    usualCnt(gasNo) = CInt(packetData)
+                    grpCnt(grpIdx) = CInt(packetData)
                     ' sum is the total record count. It sets how many LI,R requests follow.
-                    sum += usualCnt(gasNo)
-                    packetLen += 5
-                    gasNo += 1
-                Loop Until gasNo > maxGrpCnt - 1
+                    sum += grpCnt(grpIdx)
+                    packetPos += 5
+                    grpIdx += 1
+                Loop Until grpIdx > maxGrpCnt - 1
             End If
 
             'Read Zero
@@ -177,23 +177,23 @@ Public Class frmComm
                 Else
                     ' 30 fields of 4 characters (a comma and three digits) from index 9, read into
                     ' UsualDown(0..29).
-                    packetLen = 9
-                    step1 = 0
+                    packetPos = 9
+                    usualIdx = 0
                     Do
-                        If resultStr.Chars(packetLen) <> "," Then
+                        If resultStr.Chars(packetPos) <> "," Then
                             cmdResult = False
                             Exit Do
                         End If
-                        packetData = resultStr.Substring(packetLen + 1, &H3)
+                        packetData = resultStr.Substring(packetPos + 1, &H3)
                         If IsNumeric(packetData) = False Then
                             cmdResult = False
                             Exit Do
                         End If
-                        UsualDown(step1) = CInt(packetData)
+                        UsualDown(usualIdx) = CInt(packetData)
 
-                        packetLen += 4
-                        step1 += 1
-                    Loop Until step1 > maxUsualCnt - 1
+                        packetPos += 4
+                        usualIdx += 1
+                    Loop Until usualIdx > maxUsualCnt - 1
                 End If
             End If
 
@@ -203,24 +203,24 @@ Public Class frmComm
                     cmdResult = False
                 Else
                     ' 7 fields read into LastDown(0..6), in the same layout as LU.
-                    packetLen = 9
-                    step2 = 0
+                    packetPos = 9
+                    lastIdx = 0
                     Do
-                        If resultStr.Chars(packetLen) <> "," Then
+                        If resultStr.Chars(packetPos) <> "," Then
                             cmdResult = False
                             Exit Do
                         End If
 
-                        packetData = resultStr.Substring(packetLen + 1, &H3)
+                        packetData = resultStr.Substring(packetPos + 1, &H3)
                         If IsNumeric(packetData) = False Then
                             cmdResult = False
                             Exit Do
                         End If
-                        LastDown(step2) = CInt(packetData)
+                        LastDown(lastIdx) = CInt(packetData)
 
-                        packetLen += 4
-                        step2 += 1
-                    Loop Until step2 > 6
+                        packetPos += 4
+                        lastIdx += 1
+                    Loop Until lastIdx > 6
                 End If
             End If
 
@@ -266,17 +266,17 @@ Public Class frmComm
                 ' 5 list reads already done + sum record reads + the IN read. Example: sum = 20
                 ' gives 26.
                 sendCnt = &H6 + sum
-                For step3 = 1 To sum
+                For recNo = 1 To sum
                     ' The record number is zero-padded, e.g. 7 becomes "007". A NAK is recognised
                     ' only together with that echoed number.
-                    If SendCommandP(CMDeV("LI,R,") & CStr(step3).PadLeft(3, "0"c), resultStr) = False _
+                    If SendCommandP(CMDeV("LI,R,") & CStr(recNo).PadLeft(3, "0"c), resultStr) = False _
                         Or CheckSum(resultStr) = False _
-                        Or GetCmdData(resultStr) = CStr(step3).PadLeft(3, "0"c) & "," & Chr(21) Then
+                        Or GetCmdData(resultStr) = CStr(recNo).PadLeft(3, "0"c) & "," & Chr(21) Then
                         cmdResult = False
                         Exit For
                     End If
 
-                    SaveCsvRecord(writer, resultStr, True, CInt(inUsualNo(step3)))
+                    SaveCsvRecord(writer, resultStr, True, CInt(inUsualNo(recNo)))
                 Next
                 writer.Close()
 
@@ -545,7 +545,7 @@ Public Class frmComm
     Private Function CompareData(ByVal fn1 As String, ByVal fn2 As String) As Boolean
         Dim str1, str2 As String
         Dim dat1(), dat2() As String
-        Dim errCnt As Integer = 0
+        Dim diffCnt As Integer = 0
         Dim i As Integer
 
         Dim sr1 As New StreamReader(fn1, Encoding.Default)
@@ -559,17 +559,17 @@ Public Class frmComm
                 For i = 0 To dat1.Length - 1
                     If (IsNumeric(dat1(i)) AndAlso IsNumeric(dat2(i))) Then
                         If (Val(dat1(i)) <> Val(dat2(i))) Then
-                            errCnt += 1
+                            diffCnt += 1
                         End If
                     Else
                         If Trim(dat1(i)) <> Trim(dat2(i)) Then
-                            errCnt += 1
+                            diffCnt += 1
                         End If
                     End If
                 Next
             Loop
 
-            If (errCnt > 0) Then
+            If (diffCnt > 0) Then
                 Return False
             End If
 

@@ -32,7 +32,7 @@ Public Class frmMain
     Dim com_port As String
     Dim seqId As Long = 1
     Dim defSelId As Long
-    Dim m_doNot As Boolean = False
+    Dim m_settingChkAll As Boolean = False
 
     Const ISOBUTYLENE As String = "Isobutylene"
     Public editRowIndex As Integer
@@ -482,7 +482,7 @@ Public Class frmMain
         Dim row As DataGridViewRow
         Dim writer As StreamWriter
         Dim ret As Boolean = False
-        Dim GasName As String
+        Dim field As String
 
         Dim sGas(12) As String
 
@@ -498,13 +498,13 @@ Public Class frmMain
                 ' Columns 1..12 run from gas name to ppm TWA. The status icon (0) and the Upload
                 ' flag (13) are not written.
                 For i = 0 To 11
-                    GasName = row.Cells(i + 1).Value
+                    field = row.Cells(i + 1).Value
                     ' Only fields containing a comma are quoted, with inner quotes doubled.
-                    If GasName.IndexOf(",") >= 0 Then
-                        GasName = GasName.Replace("""", """""")
-                        GasName = """" & GasName & """"
+                    If field.IndexOf(",") >= 0 Then
+                        field = field.Replace("""", """""")
+                        field = """" & field & """"
                     End If
-                    sGas(i) = GasName
+                    sGas(i) = field
                 Next
                 ' The stored value is the row's 1-based favourite slot, or 0 when it is none.
                 sGas(12) = FindUsualItem(CType(row.Tag, stTag).id) + 1
@@ -777,27 +777,27 @@ Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' m_doNot stops chkAll_CheckedChanged from acting while the check box is only being set to
-    ''' match the count.
+    ''' m_settingChkAll stops chkAll_CheckedChanged from acting while the check box is only being set
+    ''' to match the count.
     ''' </summary>
     Private Sub DispItemCnt()
-        Dim al As Integer = 0
+        Dim uploadCnt As Integer = 0
         Dim row As Object
 
         For Each row In gridGasTable.Rows
-            If row.Cells(ColNumber.Upload).Value = True Then al += 1
+            If row.Cells(ColNumber.Upload).Value = True Then uploadCnt += 1
         Next
 
         ' The new-row line (SuperUser) is not a gas.
         Dim cnt As Integer = gridGasTable.RowCount - IIf(gridGasTable.AllowUserToAddRows, 1, 0)
-        lblItemCnt.Text = CStr(al) & "/" & CStr(cnt) & " " & My.Resources.STRING_007
-        m_doNot = True
-        If al < cnt Then
+        lblItemCnt.Text = CStr(uploadCnt) & "/" & CStr(cnt) & " " & My.Resources.STRING_007
+        m_settingChkAll = True
+        If uploadCnt < cnt Then
             chkAll.Checked = False
         Else
             chkAll.Checked = True
         End If
-        m_doNot = False
+        m_settingChkAll = False
     End Sub
 
     Private Sub DispErrCnt()
@@ -1175,7 +1175,7 @@ Public Class frmMain
     ''' btnAdd_Click. Entries are row ids, and 0 or values beyond the grid are skipped.
     ''' </summary>
     Private Sub setUsual()
-        Dim row As DataGridViewRow, i As Integer, rowIdx As Integer
+        Dim i As Integer, rowIdx As Integer
 
         gridUsual.Rows.Clear()
         gridGasTable.ClearSelection()
@@ -1198,9 +1198,9 @@ Public Class frmMain
     ''' checked are sent; empty rows count as failing.
     ''' </summary>
     Private Sub MakeCmdStrings()
-        Dim grup() As Char, grupCnt() As Integer
+        Dim grp() As Char, grpCnt() As Integer
         Dim row As DataGridViewRow
-        Dim i As Integer, val As Integer, grupIdx As Integer
+        Dim i As Integer, val As Integer, grpIdx As Integer
         Dim str As String = ""
         Dim va As Boolean = True
         Dim jj As Integer
@@ -1209,11 +1209,11 @@ Public Class frmMain
         Dim iblRow As DataGridViewRow = Nothing
 
         Try
-            ' grup and grupCnt get 27 slots (0..26), but only 0..25 are used.
-            ReDim grup(maxGrpCnt)
-            ReDim grupCnt(maxGrpCnt)
+            ' grp and grpCnt get 27 slots (0..26), but only 0..25 are used.
+            ReDim grp(maxGrpCnt)
+            ReDim grpCnt(maxGrpCnt)
             liwCnt = 0
-            grupIdx = 0
+            grpIdx = 0
             iblNum = 0
             defSelNum = 0
             ' Room for 1000 LI,W lines; a 1001st row raises and the catch shows its message.
@@ -1222,13 +1222,13 @@ Public Class frmMain
             ' Scans the whole grid once per letter A..Z, so gas numbers follow letter order first
             ' and grid order second. Example: Acetone, Benzene and Butane become 001, 002 and 003.
             For num = 65 To 90
-                grup(grupIdx) = Chr(num)
-                grupCnt(grupIdx) = 0
+                grp(grpIdx) = Chr(num)
+                grpCnt(grpIdx) = 0
                 For Each row In gridGasTable.Rows
                     If CheckValues(row, False) And row.Cells(ColNumber.Upload).Value = True Then
                         ' The pass for "Z" (num = 90) also takes every gas whose name does not
                         ' start with a letter, so those are numbered last.
-                        If CStr(row.Cells(ColNumber.GasName).Value).Chars(0) = grup(grupIdx) Or (num = 90 And Not IsAlphabet(CStr(row.Cells(ColNumber.GasName).Value).Chars(0))) Then
+                        If CStr(row.Cells(ColNumber.GasName).Value).Chars(0) = grp(grpIdx) Or (num = 90 And Not IsAlphabet(CStr(row.Cells(ColNumber.GasName).Value).Chars(0))) Then
                             liwCnt += 1
                             ' Factor is sent in hundredths. Example: 1.25 becomes 125 and is sent
                             ' as "00125"; CheckCellValue keeps it at or below 65530.
@@ -1259,7 +1259,7 @@ Public Class frmMain
                             str &= ","
                             str &= CStr(row.Cells(ColNumber.GasName).Value).PadRight(48)
                             liwStr(liwCnt - 1) = str
-                            grupCnt(grupIdx) += 1
+                            grpCnt(grpIdx) += 1
                             If row.Cells(ColNumber.GasName).Value = ISOBUTYLENE Then
                                 iblNum = liwCnt
                                 iblRow = row
@@ -1275,20 +1275,20 @@ Public Class frmMain
                         End If
                     End If
                 Next
-                ' grupIdx advances only for letters that have gases, so grup is packed. Letters
+                ' grpIdx advances only for letters that have gases, so grp is packed. Letters
                 ' with none are reused by the next letter.
-                If grupCnt(grupIdx) > 0 Then
-                    grupIdx += 1
+                If grpCnt(grpIdx) > 0 Then
+                    grpIdx += 1
                 End If
             Next
             ' Example: with 3 gases under A and 12 under B this starts "LN,W,A003,B012". The
             ' remaining 24 slots are ",****".
             str = CMDeV("LN,W")
             For i = 0 To maxGrpCnt - 1
-                If grupCnt(i) = 0 Then
+                If grpCnt(i) = 0 Then
                     str &= ",****"
                 Else
-                    str &= "," & grup(i) & CStr(grupCnt(i)).PadLeft(3, "0"c)
+                    str &= "," & grp(i) & CStr(grpCnt(i)).PadLeft(3, "0"c)
                 End If
             Next
             lnwStr = str
@@ -1466,7 +1466,7 @@ Public Class frmMain
     ''' and rows with a blank name or already in the list are skipped.
     ''' </summary>
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim uRow As DataGridViewRow, i As Integer, idx As Integer, row As DataGridViewRow, tag As stTag, idxCse As Integer
+        Dim uRow As DataGridViewRow, i As Integer, idx As Integer, row As DataGridViewRow, tag As stTag, idxUsual As Integer
 
         For Each row In gridGasTable.SelectedRows
 
@@ -1474,8 +1474,8 @@ Public Class frmMain
             Else
         
                 tag = row.Tag
-                idxCse = FindUsualItem(tag.id)
-                If idxCse < 0 Then
+                idxUsual = FindUsualItem(tag.id)
+                If idxUsual < 0 Then
                     idx = gridUsual.Rows.Add
                     uRow = gridUsual.Rows(idx)
                     For i = 0 To uRow.Cells.Count - 1
@@ -1788,7 +1788,7 @@ Public Class frmMain
     Public Function EncryptFile(ByVal sourceFile As String, ByVal destFile As String, ByVal password As String) As Boolean
 
         Dim cry As New System.Security.Cryptography.RijndaelManaged()
-        Dim bufffer As Byte()
+        Dim buffer As Byte()
         Dim cs As CryptoStream
         Dim ict As ICryptoTransform
         Dim size As Integer
@@ -1805,14 +1805,14 @@ Public Class frmMain
         ict = cry.CreateEncryptor()
         cs = New CryptoStream(fsDestination, ict, CryptoStreamMode.Write)
         fsSource = New IO.FileStream(sourceFile, IO.FileMode.Open, IO.FileAccess.Read)
-        bufffer = New Byte(1023) {}
+        buffer = New Byte(1023) {}
         Try
             Do
-                size = fsSource.Read(bufffer, 0, bufffer.Length)
+                size = fsSource.Read(buffer, 0, buffer.Length)
                 If size = 0 Then
                     Exit Do
                 End If
-                cs.Write(bufffer, 0, size)
+                cs.Write(buffer, 0, size)
             Loop
             EncryptFile = True
         Catch ex As Exception
@@ -1836,7 +1836,7 @@ Public Class frmMain
     Public Function DecryptFile(ByVal sourceFile As String, ByVal destFile As String, ByVal password As String) As Boolean
 
         Dim cry As New System.Security.Cryptography.RijndaelManaged()
-        Dim bufffer As Byte()
+        Dim buffer As Byte()
         Dim cs As CryptoStream
         Dim ict As ICryptoTransform
         Dim size As Integer
@@ -1855,14 +1855,14 @@ Public Class frmMain
         ' straight to destFile.
         cs = New CryptoStream(fsSource, ict, CryptoStreamMode.Read)
         fsDestination = New IO.FileStream(destFile, IO.FileMode.Create, IO.FileAccess.Write)
-        bufffer = New Byte(1023) {}
+        buffer = New Byte(1023) {}
         Try
             Do
-                size = cs.Read(bufffer, 0, bufffer.Length)
+                size = cs.Read(buffer, 0, buffer.Length)
                 If size = 0 Then
                     Exit Do
                 End If
-                fsDestination.Write(bufffer, 0, size)
+                fsDestination.Write(buffer, 0, size)
             Loop
             DecryptFile = True
         Catch ex As Exception
@@ -1924,7 +1924,7 @@ Public Class frmMain
 
         ' Checking sets Upload on every row. Unchecking clears it only on rows that are not
         ' favourites, not Isobutylene and not the default gas.
-        If m_doNot Then Return
+        If m_settingChkAll Then Return
 
         For Each row In gridGasTable.Rows
             cf = False
@@ -1953,28 +1953,28 @@ Public Class frmMain
     ''' </summary>
     Private Sub btneVselect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPGL.Click, btnPUL.Click, btnPXL.Click
         Dim path As String
-        Dim dublSel As Boolean, cf As Boolean
+        Dim otherFile As Boolean, cancel As Boolean
 
         If nUserLevel <> UserLevel.Seizo Then
-            dublSel = False
+            otherFile = False
             If g_eV = "10.6 eV" Then
                 If InStr(Me.Text, g_startPath & "\PIDlist.pgl") = 0 Then
-                    dublSel = True
+                    otherFile = True
                 End If
             ElseIf g_eV = "10.0 eV" Then
                 If InStr(Me.Text, g_startPath & "\PIDlist.pxl") = 0 Then
-                    dublSel = True
+                    otherFile = True
                 End If
             Else
                 If InStr(Me.Text, g_startPath & "\PIDlist.pul") = 0 Then
-                    dublSel = True
+                    otherFile = True
                 End If
             End If
 
-            If g_edit_sts OrElse dublSel Then
-                cf = False
-                Caution(cf)
-                If cf Then
+            If g_edit_sts OrElse otherFile Then
+                cancel = False
+                Caution(cancel)
+                If cancel Then
                     Return
                 End If
             End If

@@ -131,7 +131,7 @@ Module modApplication
     ''' quoted field too. An empty input gives one empty field.
     ''' </summary>
     Public Function SplitCsv(ByVal str As String) As String()
-        Dim iPoint As String
+        Dim field As String
         Dim lPoint As Integer
         Dim s As String
         Dim counter As Integer
@@ -151,10 +151,10 @@ Module modApplication
                     If lPoint < 0 Then Return ret
                     If lPoint + 1 >= s.Length OrElse s.Chars(lPoint + 1) <> """"c Then Exit Do
                 Loop
-                iPoint = s.Substring(0, lPoint)
+                field = s.Substring(0, lPoint)
                 counter = ret.Length
                 ReDim Preserve ret(counter)
-                ret(counter) = iPoint.Replace("""""", """")
+                ret(counter) = field.Replace("""""", """")
                 s = s.Substring(lPoint + 1)
                 If s = "" Then Exit Do
                 ' Text after a closing quote that does not start with a comma ends parsing, and
@@ -169,10 +169,10 @@ Module modApplication
                     ret(counter) = s
                     Exit Do
                 Else
-                    iPoint = s.Substring(0, lPoint)
+                    field = s.Substring(0, lPoint)
                     counter = ret.Length
                     ReDim Preserve ret(counter)
-                    ret(counter) = iPoint
+                    ret(counter) = field
                     If s.Length <= lPoint + 1 Then
                         counter = ret.Length
                         ReDim Preserve ret(counter)

@@ -81,18 +81,18 @@ Module modCommon
     Public Function InNonAsciiChar(ByVal str As String) As Integer
         Dim i As Integer
         Dim c As Char
-        Dim blResult As Integer = -1
+        Dim result As Integer = -1
 
         If str.Length > 0 Then
             For i = 0 To str.Length - 1
                 c = str.Chars(i)
                 If Asc(c) < &H20 Or Asc(c) > &H7E Then
-                    blResult = i
+                    result = i
                     Exit For
                 End If
             Next i
         End If
-        Return blResult
+        Return result
     End Function
 
 

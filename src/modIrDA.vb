@@ -62,7 +62,7 @@ Module modIrDA
     Public Function SendCommand(ByVal cmd As String, ByRef strRecvData As String) As Boolean
         Dim strSum, sendStr As String
         Dim cSendBytes() As Byte
-        Dim i, StartTime As Integer
+        Dim i, waitCnt As Integer
         Dim blResult As Boolean = False
 
         strRecvData = ""
@@ -100,7 +100,7 @@ Module modIrDA
         serialPort.Write(cSendBytes, 0, cSendBytes.Length)
 
         '-- Receive
-        For StartTime = 0 To 500 And serialPort.IsOpen
+        For waitCnt = 0 To 500 And serialPort.IsOpen
             If strRecv.Length > strRecvData.Length Then
                 strRecvData = strRecv
                 commFlag = True
@@ -111,11 +111,11 @@ Module modIrDA
                     blResult = True
                     Exit For
                 Else
-                    StartTime = 0
+                    waitCnt = 0
                 End If
             End If
             System.Threading.Thread.Sleep(10)
-        Next StartTime
+        Next waitCnt
         If blResult = False Then strRecvData = ""
         SendCommand = blResult
         Exit Function
