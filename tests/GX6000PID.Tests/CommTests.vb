@@ -2,8 +2,8 @@ Imports System.IO
 Imports GX6000PID
 
 ''' <summary>
-''' Jobs 11 to 15 against the stand-in instrument, on the far end of a socat pty pair that each
-''' test starts for itself.
+''' Talking to the instrument: the stand-in instrument, on the far end of a socat pty pair that
+''' each test starts for itself.
 ''' </summary>
 Public Class CommTests
     Implements IDisposable

@@ -1,10 +1,8 @@
 Imports System.IO
 Imports GX6000PID
 
-''' <summary>Jobs 2 to 10: the list files and the editing, through the main form's own handlers.</summary>
+''' <summary>The list files and the editing, through the main form's own handlers.</summary>
 Public Class ListTests
-    Const Header As String = "Gas name,Formula,Factor,Short name,1st Alarm,2nd Alarm,STEL,TWA,1st Alarm,2nd Alarm,STEL,TWA"
-
     Private Shared Function RowOf(ByVal f As frmMain, ByVal gas As String) As DataGridViewRow
         For Each row As DataGridViewRow In f.gridGasTable.Rows
             If CStr(row.Cells(ColNumber.GasName).Value) = gas Then Return row
