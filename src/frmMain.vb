@@ -1217,7 +1217,7 @@ Public Class frmMain
             iblNum = 0
             defSelNum = 0
             ' Room for 1000 LI,W lines; a 1001st row raises and the catch shows its message.
-            ReDim liwStr(999)
+            ReDim liwStr(PidMaxGasCnt)
 
             ' Scans the whole grid once per letter A..Z, so gas numbers follow letter order first
             ' and grid order second. Example: Acetone, Benzene and Butane become 001, 002 and 003.

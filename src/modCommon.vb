@@ -23,7 +23,7 @@ Module modCommon
     Friend g_frombtn As New Button
 #End Region
 
-#Region " RS-232-C Commnucation "
+#Region " RS-232-C Communication "
 
     ''' <summary>
     ''' The checksum is the two's complement of the byte sum, kept to 8 bits, so adding it back
